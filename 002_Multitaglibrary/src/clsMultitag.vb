@@ -91,7 +91,7 @@ Public Class clsMultitag
         ' Synchronous commands call OnComm_Disattivato first; only Continuos calls OnComm_Attivato
         ' and passes False as the last argument.
         Comunicazione.OnComm_Disattivato()
-        Comunicazione.CONT125("p", "", "", Esito, Risposta, 0, True)
+        Comunicazione.CONT125("p", "", "", Esito, Risposta, 500, True)
         AntennaPowerOff = Esito
         Sintassi = 1
         If Len(Risposta) > 0 Then
