@@ -94,7 +94,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("100")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public Property Debounce() As Integer
             Get
                 Return CType(Me("Debounce"), Integer)
