@@ -108,9 +108,9 @@ Friend Module modLettori
     End Function
 
 
-    Private Function Binario(ByRef val_Renamed As String) As String
+    Private Function Binario(ByRef val As String) As String
         Binario = ""
-        Select Case val_Renamed
+        Select Case val
             Case "0" : Binario = "0000"
             Case "1" : Binario = "0001"
             Case "2" : Binario = "0010"
@@ -130,9 +130,9 @@ Friend Module modLettori
         End Select
     End Function
 
-    Private Function Esad(ByRef val_Renamed As String) As String
+    Private Function Esad(ByRef val As String) As String
         Esad = ""
-        Select Case val_Renamed
+        Select Case val
             Case "0000" : Esad = "0"
             Case "0001" : Esad = "1"
             Case "0010" : Esad = "2"
@@ -163,9 +163,8 @@ Friend Module modLettori
         ' byte.
         crc = crc Xor (data << 8)
         For i = 0 To 7
-            ' VerdeScuro is 32768 (&H8000), used here as the mask for the top CRC bit.
-            If (crc And VerdeScuro) Then
-                crc = CUShort((crc << &H1) Xor &H1021)
+            If (crc And &H8000) Then
+                crc = CUShort((crc << 1) Xor &H1021)
             Else
 
                 ' The UInt16 shift drops the top bit, which keeps crc to 16 bits.
